@@ -32,7 +32,7 @@ Public Class TheDetailsToolsCommand
         Dim script As String = "! -_RunScript (" & vbCrLf
         script &= "Option Explicit" & vbCrLf
         script &= "'Script version 10/01/2011" & vbCrLf
-        script &= "'Private OldScale" & vbCrLf
+        script &= "Private OldScale" & vbCrLf
         script &= "'If isEmpty(OldScale) Then" & vbCrLf
         script &= "'" & vbTab & "OldScale = 1" & vbCrLf
         script &= "'End If" & vbCrLf

@@ -56,7 +56,7 @@ Public Overrides Function RunCommand(ByVal context As RMA.Rhino.IRhinoCommandCon
   ScriptString = ScriptString & vbTab & "If Not IsNull(NumOfPoints) Then" & vbCrLf
   ScriptString = ScriptString & vbTab & vbTab & "Dim strCommandText, NumToExe" & vbCrLf
   ScriptString = ScriptString & vbTab & vbTab & "" & vbCrLf
-  ' Each word maps to the count used on all three axes.
+  ' Each word maps to the count used on all three axes, and "custom" asks for that count.
   ScriptString = ScriptString & vbTab & vbTab & "Select Case NumOfPoints" & vbCrLf
   ScriptString = ScriptString & vbTab & vbTab & vbTab & "Case ""one""" & vbCrLf
   ScriptString = ScriptString & vbTab & vbTab & vbTab & vbTab & "NumToExe = 1" & vbCrLf
@@ -90,6 +90,9 @@ Public Overrides Function RunCommand(ByVal context As RMA.Rhino.IRhinoCommandCon
   ScriptString = ScriptString & vbTab & vbTab & vbTab & vbTab & "NumToExe = 15" & vbCrLf
   ScriptString = ScriptString & vbTab & vbTab & vbTab & "Case ""sixteen""" & vbCrLf
   ScriptString = ScriptString & vbTab & vbTab & vbTab & vbTab & "NumToExe = 16" & vbCrLf
+  ScriptString = ScriptString & vbTab & vbTab & vbTab & "Case ""custom""" & vbCrLf
+  ScriptString = ScriptString & vbTab & vbTab & vbTab & vbTab & "NumToExe = Rhino.GetInteger(""Number of edit points"", 4)" & vbCrLf
+  ScriptString = ScriptString & vbTab & vbTab & vbTab & vbTab & "If IsNull(NumToExe) Then Exit Sub" & vbCrLf
   ScriptString = ScriptString & vbTab & vbTab & "End Select" & vbCrLf
   ScriptString = ScriptString & vbTab & vbTab & "" & vbCrLf
   ' The same count goes to X, Y and Z, so "four" builds a cage of 4 × 4 × 4 = 64 control points.
