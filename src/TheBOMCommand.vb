@@ -101,7 +101,7 @@ Public Class TheBOMCommand
         strScript = strScript & vbTab & "Set objFso = CreateObject(" & chr(34) & "Scripting.FileSystemObject" & chr(34) & ")" & vbCrLf
         ' GetSpecialFolder(2) is the temporary folder, so the material list is per user and is
         ' lost if that folder is cleared.
-        strScript = strScript & vbTab & "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + " & chr(34) & "MaterialSpecificGravityList.ini" & chr(34) & vbCrLf
+        strScript = strScript & vbTab & "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + " & chr(34) & "\MaterialSpecificGravityList.ini" & chr(34) & vbCrLf
         strScript = strScript & vbTab & "If Not objFso.FileExists(FileLocation) Then" & vbCrLf
         strScript = strScript & vbTab & vbTab & "objFso.CreateTextFile(FileLocation)" & vbCrLf
         strScript = strScript & vbTab & vbTab & "Set objFso = Nothing" & vbCrLf

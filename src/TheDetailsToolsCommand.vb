@@ -246,6 +246,8 @@ Public Class TheDetailsToolsCommand
         script &= vbTab & vbTab & vbTab & vbTab & "Exit Sub" & vbTab & vbTab & vbTab & vbCrLf
         script &= vbTab & vbTab & vbTab & "End If" & vbCrLf
         script &= vbTab & vbTab & "End If" & vbTab & vbCrLf
+        script &= vbTab & "Else" & vbCrLf
+        script &= vbTab & vbTab & "Exit Sub" & vbCrLf
         script &= vbTab & "End If" & vbCrLf
         script &= vbTab & vbCrLf
         script &= vbTab & vbCrLf

@@ -85,7 +85,7 @@ Public Class TheEditCustomMaterialsCommand
         script &= vbTab & vbCrLf
         script &= vbTab & "Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf
         ' Folder 2 is the system temporary folder.
-        script &= vbTab & "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""MaterialSpecificGravityList.ini""" & vbCrLf
+        script &= vbTab & "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\MaterialSpecificGravityList.ini""" & vbCrLf
         script &= vbTab & "If objFso.FileExists(FileLocation) Then" & vbCrLf
         script &= vbTab & vbTab & vbCrLf
         ' Quoting the path keeps paths with spaces intact. vbfalse keeps the command from being

@@ -73,7 +73,8 @@ Public Overrides Function RunCommand(ByVal context As RMA.Rhino.IRhinoCommandCon
     script = script & vbCrLf & "			"
     script = script & vbCrLf & "			"
     ' The two new lines plus both picked curves form a loop. JoinCurves with True deletes the four
-    ' inputs, and the first joined curve is the one reported on.
+    ' inputs, and the first joined curve is the one reported on. A failed join, as when the curves
+    ' already touch and a line comes out zero length, returns Null and reports nothing.
     script = script & vbCrLf & "			Dim arrToJoin(3), arrFinalCurve, strFinalCurve"
     script = script & vbCrLf & "			"
     script = script & vbCrLf & "			arrToJoin(0) = Line1"
@@ -81,15 +82,17 @@ Public Overrides Function RunCommand(ByVal context As RMA.Rhino.IRhinoCommandCon
     script = script & vbCrLf & "			arrToJoin(2) = arrObjects(0)"
     script = script & vbCrLf & "			arrToJoin(3) = arrObjects(1)"
     script = script & vbCrLf & "			arrFinalCurve = Rhino.JoinCurves (arrToJoin, vbtrue)"
-    script = script & vbCrLf & "			strFinalCurve = arrFinalCurve(0)"
-    script = script & vbCrLf & "			Rhino.SelectObject strFinalCurve"
-    script = script & vbCrLf & "			"
-    script = script & vbCrLf & "			If Rhino.IsCurve(strFinalCurve) Then"
+    script = script & vbCrLf & "			If IsArray(arrFinalCurve) Then"
+    script = script & vbCrLf & "				strFinalCurve = arrFinalCurve(0)"
+    script = script & vbCrLf & "				Rhino.SelectObject strFinalCurve"
+    script = script & vbCrLf & "				"
+    script = script & vbCrLf & "				If Rhino.IsCurve(strFinalCurve) Then"
     ' Planarity only changes the message. A non-planar loop is kept as it is.
-    script = script & vbCrLf & "				If Rhino.IsCurvePlanar(strFinalCurve) Then"
-    script = script & vbCrLf & "					Rhino.Print ""4 curves joined into one closed planar polycurve."""
-    script = script & vbCrLf & "				Else"
-    script = script & vbCrLf & "					Rhino.Print ""4 curves joined into one closed NON-PLANAR polycurve."""
+    script = script & vbCrLf & "					If Rhino.IsCurvePlanar(strFinalCurve) Then"
+    script = script & vbCrLf & "						Rhino.Print ""4 curves joined into one closed planar polycurve."""
+    script = script & vbCrLf & "					Else"
+    script = script & vbCrLf & "						Rhino.Print ""4 curves joined into one closed NON-PLANAR polycurve."""
+    script = script & vbCrLf & "					End If"
     script = script & vbCrLf & "				End If"
     script = script & vbCrLf & "			End If"
     script = script & vbCrLf & "			Rhino.EnableRedraw(vbTrue)"

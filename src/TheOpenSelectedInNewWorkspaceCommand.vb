@@ -36,7 +36,7 @@ Public Overrides Function RunCommand(ByVal context As RMA.Rhino.IRhinoCommandCon
   ScriptString = ScriptString & vbTab & vbTab & "Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf
   ' GetSpecialFolder(2) is the system temporary folder. The file name is fixed, so every run
   ' writes to the same path.
-  ScriptString = ScriptString & vbTab & vbTab & "strFilePath = objFso.GetSpecialFolder(2) + ""tempfile.3dm""" & vbCrLf
+  ScriptString = ScriptString & vbTab & vbTab & "strFilePath = objFso.GetSpecialFolder(2) + ""\tempfile.3dm""" & vbCrLf
   ScriptString = ScriptString & vbTab & vbTab & "Rhino.Command ""_-export "" & CHR(34) & strFilePath & CHR(34)" & vbCrLf
   ' Runs after the export so the file exists on disk when _run reads it.
   ScriptString = ScriptString & vbTab & vbTab & "Rhino.Command ""_run "" & CHR(34) & strFilePath & CHR(34)" & vbCrLf

@@ -81,7 +81,7 @@ Public Class TheSetRealMaterialCommand
         strScript = strScript & "	" & vbCrLf
         strScript = strScript & "	Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf
         ' GetSpecialFolder(2) is the temporary folder.
-        strScript = strScript & "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""MaterialSpecificGravityList.ini""" & vbCrLf
+        strScript = strScript & "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\MaterialSpecificGravityList.ini""" & vbCrLf
         ' The default text is written only when the file is missing, so the user's edits survive
         ' later runs.
         strScript = strScript & "	If Not objFso.FileExists(FileLocation) Then" & vbCrLf

@@ -44,7 +44,7 @@ Const MY_SCRIPT As String = "! -_RunScript (" & vbCrLf & _
 "	" & vbCrLf & _
 "	" & vbCrLf & _
 "	Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf & _
-"	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""TimeTracker.txt""" & vbCrLf & _
+"	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\TimeTracker.txt""" & vbCrLf & _
 "	If Not objFso.FileExists(FileLocation) Then" & vbCrLf & _
 "		objFso.CreateTextFile(FileLocation)" & vbCrLf & _
 "	End If" & vbCrLf & _
@@ -135,7 +135,7 @@ Const MY_SCRIPT As String = "! -_RunScript (" & vbCrLf & _
 "	" & vbCrLf & _
 "	" & vbCrLf & _
 "	Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf & _
-"	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""TimeTracker.txt""" & vbCrLf & _
+"	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\TimeTracker.txt""" & vbCrLf & _
 "	If Not objFso.FileExists(FileLocation) Then" & vbCrLf & _
 "		objFso.CreateTextFile(FileLocation)" & vbCrLf & _
 "	End If" & vbCrLf & _

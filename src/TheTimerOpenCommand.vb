@@ -32,7 +32,7 @@ Public Class TheTimerOpenCommand
     "	Dim objFso" & vbCrLf & _
     "	" & vbCrLf & _
     "	Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf & _
-    "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""TimeTracker.txt""" & vbCrLf & _
+    "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\TimeTracker.txt""" & vbCrLf & _
     "	If Not objFso.FileExists(FileLocation) Then" & vbCrLf & _
     "		objFso.CreateTextFile(FileLocation)" & vbCrLf & _
     "	End If" & vbCrLf & _

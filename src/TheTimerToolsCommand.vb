@@ -85,7 +85,7 @@ Public Class TheTimerToolsCommand
         script &= vbTab & "Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf
         ' GetSpecialFolder(2) is the temporary folder. OpenTimer builds the path the same way, and
         ' both must match to use one file.
-        script &= vbTab & "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""TimeTracker.txt""" & vbCrLf
+        script &= vbTab & "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\TimeTracker.txt""" & vbCrLf
         script &= vbTab & "If Not objFso.FileExists(FileLocation) Then" & vbCrLf
         ' Creating the file here lets the FileExists check below pass on first use.
         script &= vbTab & vbTab & "objFso.CreateTextFile(FileLocation)" & vbCrLf
@@ -124,7 +124,7 @@ Public Class TheTimerToolsCommand
         script &= vbTab & "Dim objFso" & vbCrLf
         script &= vbTab & vbCrLf
         script &= vbTab & "Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf
-        script &= vbTab & "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""TimeTracker.txt""" & vbCrLf
+        script &= vbTab & "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\TimeTracker.txt""" & vbCrLf
         script &= vbTab & "If Not objFso.FileExists(FileLocation) Then" & vbCrLf
         script &= vbTab & vbTab & "objFso.CreateTextFile(FileLocation)" & vbCrLf
         script &= vbTab & "End If" & vbCrLf

@@ -7,11 +7,13 @@ Public Class CommandTests
     <InlineData("BOM", "Sub SendToExcel(CBtext, Z)")>
     <InlineData("DeleteObjectData", "Object data to delete from selected objects")>
     <InlineData("DetailsTools", vbLf & "Private OldScale")>
+    <InlineData("DetailsTools", vbTab & "Else" & vbCrLf & vbTab & vbTab & "Exit Sub" & vbCrLf & vbTab & "End If")>
     <InlineData("DotWithData", "Function BBoxCentre(BBox)")>
     <InlineData("EditCustomMaterials", "If objFso.FileExists(FileLocation) Then")>
     <InlineData("HideCurves", "curves were hidden")>
     <InlineData("HidePoints", "points were hidden")>
     <InlineData("JoinCurvesByClosestEnds", "_CloseCrv")>
+    <InlineData("JoinCurvesByClosestEnds", "If IsArray(arrFinalCurve) Then")>
     <InlineData("MagicCap", "_extrudecrv _pause _bothsides=yes cap=no 1")>
     <InlineData("MatchObjectNote", "select object to copy object note from")>
     <InlineData("MatchRealMaterial", "select object to copy real material from")>
