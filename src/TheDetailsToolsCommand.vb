@@ -13,8 +13,7 @@ Public Class TheDetailsToolsCommand
     ''' different command.
     ''' </summary>
     Public Overrides Function CommandUUID() As System.Guid
-        Dim commandId As System.Guid = New System.Guid("{54abe238-20de-409d-ab39-9cf99de6c518}")
-        Return commandId
+        Return New System.Guid("{54abe238-20de-409d-ab39-9cf99de6c518}")
     End Function
 
     Public Overrides Function EnglishCommandName() As String

@@ -9,8 +9,7 @@ Public Class TheDotWithDataCommand
     End Sub
 
     Public Overrides Function CommandUUID() As System.Guid
-        Dim commandId As System.Guid = New System.Guid("{0415b045-5aa0-4745-b85a-860bc2113e1e}")
-        Return commandId
+        Return New System.Guid("{0415b045-5aa0-4745-b85a-860bc2113e1e}")
     End Function
 
     Public Overrides Function EnglishCommandName() As String

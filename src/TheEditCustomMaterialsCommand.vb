@@ -9,8 +9,7 @@ Public Class TheEditCustomMaterialsCommand
     End Sub
 
     Public Overrides Function CommandUUID() As System.Guid
-        Dim commandId As System.Guid = New System.Guid("{4e2088ce-7a55-473b-8027-d736e8c4d604}")
-        Return commandId
+        Return New System.Guid("{4e2088ce-7a55-473b-8027-d736e8c4d604}")
     End Function
 
     Public Overrides Function EnglishCommandName() As String

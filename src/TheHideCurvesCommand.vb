@@ -4,8 +4,7 @@ Public Class TheHideCurvesCommand
 Inherits RMA.Rhino.MRhinoScriptCommand
 
 Public Overrides Function CommandUUID() As System.Guid
-    Dim guid As New System.Guid("{26b2e8db-472a-4578-8070-f2e88ac72342}")
-    Return guid
+    Return New System.Guid("{26b2e8db-472a-4578-8070-f2e88ac72342}")
 End Function
 
 Public Overrides Function EnglishCommandName() As String

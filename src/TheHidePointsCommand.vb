@@ -4,8 +4,7 @@ Public Class TheHidePointsCommand
 Inherits RMA.Rhino.MRhinoScriptCommand
 
 Public Overrides Function CommandUUID() As System.Guid
-    Dim guid As New System.Guid("{d158a471-50e7-45f1-b263-d1c7ddf41e53}")
-    Return guid
+    Return New System.Guid("{d158a471-50e7-45f1-b263-d1c7ddf41e53}")
 End Function
 
 Public Overrides Function EnglishCommandName() As String

@@ -4,8 +4,7 @@ Public Class TheJoinCurvesByClosestEndsCommand
 Inherits RMA.Rhino.MRhinoScriptCommand
 
 Public Overrides Function CommandUUID() As System.Guid
-    Dim guid As New System.Guid("{fb0eb8ab-4171-4c83-a1d4-4241f5ac6687}")
-    Return guid
+    Return New System.Guid("{fb0eb8ab-4171-4c83-a1d4-4241f5ac6687}")
 End Function
 
 Public Overrides Function EnglishCommandName() As String

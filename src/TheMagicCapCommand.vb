@@ -4,8 +4,7 @@ Public Class TheMagicCapCommand
 Inherits RMA.Rhino.MRhinoScriptCommand
 
 Public Overrides Function CommandUUID() As System.Guid
-    Dim guid As New System.Guid("{8461d669-b2a1-473b-a5d4-c2b7701d60fc}")
-    Return guid
+    Return New System.Guid("{8461d669-b2a1-473b-a5d4-c2b7701d60fc}")
 End Function
 
 Public Overrides Function EnglishCommandName() As String

@@ -4,8 +4,7 @@ Public Class TheMatchObjectNoteCommand
 Inherits RMA.Rhino.MRhinoScriptCommand
 
 Public Overrides Function CommandUUID() As System.Guid
-    Dim guid As New System.Guid("{a118c76d-7907-4d2a-b555-4942314f5417}")
-    Return guid
+    Return New System.Guid("{a118c76d-7907-4d2a-b555-4942314f5417}")
 End Function
 
 ''' <summary>

@@ -4,8 +4,7 @@ Public Class TheMatchRealMaterialCommand
 Inherits RMA.Rhino.MRhinoScriptCommand
 
 Public Overrides Function CommandUUID() As System.Guid
-    Dim guid As New System.Guid("{8bc7a7f7-ce8d-4d6c-a08e-4d144f699c05}")
-    Return guid
+    Return New System.Guid("{8bc7a7f7-ce8d-4d6c-a08e-4d144f699c05}")
 End Function
 
 Public Overrides Function EnglishCommandName() As String

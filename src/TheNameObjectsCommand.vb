@@ -4,8 +4,7 @@ Public Class TheNameObjectsCommand
 Inherits RMA.Rhino.MRhinoScriptCommand
 
 Public Overrides Function CommandUUID() As System.Guid
-    Dim guid As New System.Guid("{40f5a389-c917-4e2e-ab36-09484d991553}")
-    Return guid
+    Return New System.Guid("{40f5a389-c917-4e2e-ab36-09484d991553}")
 End Function
 
 Public Overrides Function EnglishCommandName() As String

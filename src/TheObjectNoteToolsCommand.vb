@@ -4,8 +4,7 @@ Public Class TheObjectNoteToolsCommand
 Inherits RMA.Rhino.MRhinoScriptCommand
 
 Public Overrides Function CommandUUID() As System.Guid
-    Dim guid As New System.Guid("{7ca9f191-0fa3-4cd3-8cab-b928d5734ade}")
-    Return guid
+    Return New System.Guid("{7ca9f191-0fa3-4cd3-8cab-b928d5734ade}")
 End Function
 
 Public Overrides Function EnglishCommandName() As String

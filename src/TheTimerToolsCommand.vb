@@ -9,8 +9,7 @@ Imports RMA.Collections
 Public Class TheTimerToolsCommand
     Inherits RMA.Rhino.MRhinoScriptCommand
     Public Overrides Function CommandUUID() As Guid
-        Dim rc As Guid = New Guid("{84b6fece-7d8d-4714-946a-c6cbd9950140}")
-        Return rc
+        Return New Guid("{84b6fece-7d8d-4714-946a-c6cbd9950140}")
     End Function
 
     Public Overrides Function EnglishCommandName() As String

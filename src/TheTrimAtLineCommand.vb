@@ -8,8 +8,7 @@ Imports RMA.Collections
 Public Class TheTrimAtLineCommand
     Inherits RMA.Rhino.MRhinoScriptCommand
     Public Overrides Function CommandUUID() As Guid
-        Dim rc As Guid = New Guid("{18a30ffc-cd59-43e6-b64a-61eb7f2f2fc7}")
-        Return rc
+        Return New Guid("{18a30ffc-cd59-43e6-b64a-61eb7f2f2fc7}")
     End Function
 
     Public Overrides Function EnglishCommandName() As String

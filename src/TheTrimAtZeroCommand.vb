@@ -8,8 +8,7 @@ Imports RMA.Collections
 Public Class TheTrimAtZeroCommand
     Inherits RMA.Rhino.MRhinoScriptCommand
     Public Overrides Function CommandUUID() As Guid
-        Dim rc As Guid = New Guid("{33d0f649-5d0c-4ef1-a406-bc6e7dd47cdf}")
-        Return rc
+        Return New Guid("{33d0f649-5d0c-4ef1-a406-bc6e7dd47cdf}")
     End Function
 
     Public Overrides Function EnglishCommandName() As String

@@ -9,8 +9,7 @@ Imports RMA.Collections
 Public Class TheZoomToUnlockedAllCommand
     Inherits RMA.Rhino.MRhinoScriptCommand
     Public Overrides Function CommandUUID() As Guid
-        Dim rc As Guid = New Guid("{3cfd7bf1-e85e-485e-8ffd-92e8d47c4d65}")
-        Return rc
+        Return New Guid("{3cfd7bf1-e85e-485e-8ffd-92e8d47c4d65}")
     End Function
 
     Public Overrides Function EnglishCommandName() As String

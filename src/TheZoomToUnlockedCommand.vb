@@ -9,8 +9,7 @@ Imports RMA.Collections
 Public Class TheZoomToUnlockedCommand
     Inherits RMA.Rhino.MRhinoScriptCommand
     Public Overrides Function CommandUUID() As Guid
-        Dim rc As Guid = New Guid("{95b2e490-faf4-4c80-af4e-8dc2410ea2c1}")
-        Return rc
+        Return New Guid("{95b2e490-faf4-4c80-af4e-8dc2410ea2c1}")
     End Function
 
     Public Overrides Function EnglishCommandName() As String
