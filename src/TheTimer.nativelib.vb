@@ -123,9 +123,9 @@ Const MY_SCRIPT As String = "! -_RunScript (" & vbCrLf & _
 "'Script written by Alex Sample with help from Jordan Example" & vbCrLf & _
 "'www.toolmaker.example" & vbCrLf & _
 "'Script version Monday, September 14, 2009 2:08:25 PM" & vbCrLf & _
-"StartProjectTimer" & vbCrLf & _
+"StopProjectTimer" & vbCrLf & _
 "	" & vbCrLf & _
-"Sub StartProjectTimer" & vbCrLf & _
+"Sub StopProjectTimer" & vbCrLf & _
 "	Dim CurrentMinute" & vbCrLf & _
 "	Dim strProjectNumber : strProjectNumber = Rhino.GetDocumentData(""ProjectInfo"", ""Number"")" & vbCrLf & _
 "	If IsNull(strProjectNumber) Then" & vbCrLf & _
