@@ -30,8 +30,8 @@ Public Class TheBOMCommand
         ' everything between them is taken as script text.
         Dim strScript As String = "! -_RunScript (" & vbCrLf
         ' Every generated line ends in vbCrLf because VBScript ends statements at line breaks. Any
-        ' double quote inside the script has to be written as chr(34), or it would end this VB
-        ' string early.
+        ' double quote inside the script is written here as chr(34), which keeps it apart from the
+        ' quotes that delimit these VB strings.
         strScript = strScript & "Option Explicit" & vbCrLf
         strScript = strScript & "'Script version Monday, September 14, 2009 2:08:25 PM" & vbCrLf
         strScript = strScript & vbTab & vbCrLf

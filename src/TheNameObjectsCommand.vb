@@ -16,8 +16,8 @@ Public Overrides Function RunCommand(ByVal context As RMA.Rhino.IRhinoCommandCon
     Dim script As String
     script = "! -_RunScript ("
     script = script & vbCrLf & "Option Explicit"
-    ' Unlike the other commands, the sub is declared first and then called by the NameMany line
-    ' just before the closing ")".
+    ' Unlike most other commands here, the sub is declared first and then called by the NameMany
+    ' line just before the closing ")".
     script = script & vbCrLf & "Sub NameMany()"
     script = script & vbCrLf & "	Rhino.Print ""V1.0 - Plugin created by Sam Sample - www.samplestudio.example"""
     script = script & vbCrLf & "		"
